@@ -97,12 +97,12 @@ Partial Class UserControl1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.WebBrowser1)
         Me.Controls.Add(Me.Button4)
         Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.NumericUpDown1)
         Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.WebBrowser1)
         Me.Name = "UserControl1"
         Me.Size = New System.Drawing.Size(600, 600)
         CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()

@@ -90,11 +90,11 @@ Public Class UserControl1
         Me.WebBrowser1.Document.InvokeScript("Del_Photo_Mark1", New String() {Index})
     End Sub
     Public Sub ShowTab(ByVal index As Tab)
-
+        Me.WebBrowser1.Document.InvokeScript("ShowTab", New String() {index})
     End Sub
 
     Public Sub ClearTab(ByVal index As Tab)
-        Me.WebBrowser1.Document.InvokeScript("clearOverlays", New String() {})
+        Me.WebBrowser1.Document.InvokeScript("clearOverlays", New String() {index})
     End Sub
 
     Public Sub ClearTrace()
@@ -107,6 +107,15 @@ Public Class UserControl1
 
     Public Sub Set_TdCount(ByVal int_TD_Count As String)
         Me.WebBrowser1.Document.InvokeScript("Set_TD_Count", New String() {int_TD_Count})
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Move2Mark(MapStatus, NumericUpDown1.Value)
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        DrawLine("0,12,15,9", "10,12,15,13", "0,0.11,0.22,0.33", "08:00,08:01,08:02,08:03", "25083359,25084359,25085359,25086359", "121563190,121563290,121563190,121563090", "#FF0000")
+        Call ShowTab(Tab.Trace)
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click

@@ -41,7 +41,7 @@ Partial Class UserControl1
         Me.WebBrowser1.ScrollBarsEnabled = False
         Me.WebBrowser1.Size = New System.Drawing.Size(600, 600)
         Me.WebBrowser1.TabIndex = 0
-        Me.WebBrowser1.Url = New System.Uri("D:\程式\GoogleHtml\GoogleMapControl\GoogleMapControl\Map.html", System.UriKind.Absolute)
+        Me.WebBrowser1.Url = New System.Uri(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(GetType(UserControl1).Assembly.Location), "Map.html"), System.UriKind.Absolute)
         Me.WebBrowser1.WebBrowserShortcutsEnabled = False
         '
         'Button1

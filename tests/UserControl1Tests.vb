@@ -17,6 +17,8 @@ Public Class UserControl1Tests
             Dim map = Host(form)
             Assert.Same(map, CType(map.Controls("WebBrowser1"), WebBrowser).ObjectForScripting)
             Assert.False(map.Controls("NumericUpDown1").Enabled)
+            ' The docked page lies under the button bar, so a click there reaches the button.
+            Assert.Same(map.Controls("Button1"), map.GetChildAtPoint(map.Controls("Button1").Location))
         End Using
     End Sub
 
